@@ -200,11 +200,11 @@ Public Class FileUtil
 
         Dim logpath = System.Configuration.ConfigurationManager.AppSettings("logpath")
         Dim logfilename = System.Configuration.ConfigurationManager.AppSettings("logfilename")
-        ' Convert.ToDecimal gives 0 for a missing key, so only text that fails to parse falls back
-        ' to 32. With a limit of 0, any existing log is deleted on every call.
+        ' A missing key or text that fails to parse falls back to 32. With a limit of 0, any
+        ' existing log is deleted on every call.
         Dim logfilesizeLimitMB As Decimal = Nothing
         Try
-            logfilesizeLimitMB = Convert.ToDecimal(System.Configuration.ConfigurationManager.AppSettings("logfilesizeLimitMB"))
+            logfilesizeLimitMB = Decimal.Parse(System.Configuration.ConfigurationManager.AppSettings("logfilesizeLimitMB"))
         Catch ex As Exception
             logfilesizeLimitMB = 32
         End Try

@@ -54,15 +54,13 @@ Module Module1
         argDictionary.TryGetValue("O", Option_)
 
         If String.IsNullOrEmpty(Id) Then
-            ' The serviceid key must exist in configuration, since ToString on a missing value
-            ' throws.
-            Id = System.Configuration.ConfigurationManager.AppSettings("serviceid").ToString()
+            Id = System.Configuration.ConfigurationManager.AppSettings("serviceid")
             If String.IsNullOrEmpty(Id) Then Exit Sub
 
         End If
 
         If String.IsNullOrEmpty(Key) Then
-            Key = System.Configuration.ConfigurationManager.AppSettings("servicekey").ToString()
+            Key = System.Configuration.ConfigurationManager.AppSettings("servicekey")
             If String.IsNullOrEmpty(Key) Then Exit Sub
 
         End If

@@ -11,8 +11,10 @@ Public Class ServiceUtil
 
     Try
       Output = Proxy.SendMessageByServiceKey(ServiceId, Servicekey, SendFrom, SendTo, Text, ScheduledDelivery, SendOption)
+      Proxy.Close()
 
     Catch ex As Exception
+      Proxy.Abort()
 
       Dim innerException As Exception
       innerException = ex
