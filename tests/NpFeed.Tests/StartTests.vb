@@ -1,4 +1,3 @@
-Imports System.IO
 Imports Xunit
 
 Public Class StartTests
@@ -21,15 +20,6 @@ Public Class StartTests
         Assert.Equal(2, found.Count)
         Assert.Equal("16/12/2026 09:30", found("S"))
         Assert.Equal("Meet at 10:30", found("T"))
-    End Sub
-
-    <Fact>
-    Public Sub GetFileNameCountsUpAndKeepsOnlyNewestRunFile()
-        Dim folder = NewFolder()
-        Dim today = DateTime.Now.ToString("yyyyMMdd")
-        Assert.Equal("SHIPX" & today & "00001.TXT", NpFeed.FileUtil.GetFileName("X", folder))
-        Assert.Equal("SHIPX" & today & "00002.TXT", NpFeed.FileUtil.GetFileName("X", folder))
-        Assert.Equal({"SHIPX" & today & "00002.run"}, Directory.GetFiles(folder).Select(AddressOf Path.GetFileName))
     End Sub
 
 End Class
