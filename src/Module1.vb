@@ -6,8 +6,7 @@ Imports System.Configuration
 Module Module1
 
     Sub Main(ByVal args As String())
-        Dim startTime As DateTime = Now
-        FileUtil._Starttimestamp = startTime.ToString
+        FileUtil._Starttimestamp = Now.ToString
 
         Dim filepath As String = System.Configuration.ConfigurationManager.AppSettings("filepath")
 
@@ -74,8 +73,7 @@ Module Module1
 
         If String.IsNullOrEmpty(Option_) Then
 
-            ' The integer 1 is stored as the text "1".
-            Option_ = 1
+            Option_ = "1"
         Else
             ' Any value other than "1" or "2" ends the run without sending.
             If Option_.ToUpper <> "1" AndAlso Option_ <> "2" Then Exit Sub
